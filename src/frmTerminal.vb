@@ -829,7 +829,7 @@ Public Class frmTerminal
 
         dArray = System.Text.Encoding.Default.GetBytes(str)
         Try
-            UDP_Out.Connect(IPAddress.Parse("239.255.255.250"), 1900)
+            UDP_Out.Connect(IPAddress.Parse(My.Settings.SsdpAddr), 1900)
             UDP_Out.Send(dArray, dArray.Length)
             UDP_Out.Close()
             UDP_Out = Nothing

@@ -187,6 +187,18 @@ Namespace My
                 Me("CharacteristicValue") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("239.255.255.250")>  _
+        Public Property SsdpAddr() As String
+            Get
+                Return CType(Me("SsdpAddr"),String)
+            End Get
+            Set
+                Me("SsdpAddr") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

@@ -1,0 +1,50 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' Starts the program as its own entry point does, on a thread of its own, and runs test code on
+' that thread: My.Forms' default instances (frmTerminal in the dialogs) belong to it.
+Public Class Program
+    Implements IDisposable
+
+    Private Shared RegistryDir As String
+    Private ReadOnly UiThread As Threading.Thread
+    Public ReadOnly Terminal As valraBex.frmTerminal
+
+    ' The adapters in a private registry: FTDI 0403/6015 on COM9, another VID/PID on COM8
+    Shared Sub New()
+        RegistryDir = IO.Path.Combine(IO.Path.GetTempPath(), "valraBex.Tests." & Process.GetCurrentProcess.Id)
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", RegistryDir)
+        Dim Base As String = "SYSTEM\CurrentControlSet\Enum\"
+        Registry.LocalMachine.CreateSubKey(Base & "FTDIBUS\VID_0403+PID_6015+FT1A2B3CA\0000\Device Parameters").SetValue("PortName", "COM9")
+        Registry.LocalMachine.CreateSubKey(Base & "USB\VID_10C4&PID_EA60\0001\Device Parameters").SetValue("PortName", "COM8")
+    End Sub
+
+    Public Sub New(Optional ByVal port As String = "")
+        valraBex.My.MySettings.Default.SsdpAddr = "127.0.0.1"
+        valraBex.My.MySettings.Default.port = port
+        UiThread = New Threading.Thread(Sub() GetType(valraBex.frmTerminal).Assembly.EntryPoint.Invoke(Nothing, {New String() {}}))
+        UiThread.SetApartmentState(Threading.ApartmentState.STA)
+        UiThread.Start()
+        Dim Waited As Stopwatch = Stopwatch.StartNew
+        Do Until Not IsNothing(Terminal) AndAlso Terminal.IsHandleCreated AndAlso Terminal.Visible
+            If Waited.ElapsedMilliseconds > 20000 Then Throw New TimeoutException("frmTerminal did not open")
+            Threading.Thread.Sleep(50)
+            For Each Form As Form In Application.OpenForms
+                If TypeOf Form Is valraBex.frmTerminal Then Terminal = Form
+            Next
+        Loop
+    End Sub
+
+    ' Runs code on the program's thread (Mono's Invoke runs it on the caller's)
+    Public Function Ui(Of T)(ByVal code As Func(Of T)) As T
+        Return Terminal.EndInvoke(Terminal.BeginInvoke(code))
+    End Function
+
+    Public Sub Ui(ByVal code As Action)
+        Terminal.EndInvoke(Terminal.BeginInvoke(code))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui(Sub() Terminal.Close())
+        UiThread.Join(10000)
+    End Sub
+End Class

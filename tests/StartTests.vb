@@ -1,0 +1,25 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub MainWindowOpensWithCommandsAndFollowsResize()
+        Using App As New Program
+            Dim Commands As String() = App.Ui(Function() App.Terminal.cmbCommand.Items.Cast(Of String).ToArray)
+            Assert.Equal({"Scanning enable", "Scanning disable", "Read BDADDR", "Create connection ...", "Disconnect ...", "Read by type ...", "Write by handle ..."}, Commands)
+            Dim Widths As Integer() = App.Ui(Function()
+                                                 App.Terminal.Width = 900
+                                                 Return {App.Terminal.SplitContainer1.Width, App.Terminal.lsvFrame.Width}
+                                             End Function)
+            Assert.Equal({894, App.Ui(Function() App.Terminal.SplitContainer1.Panel1.Width) - 6}, Widths)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PortListsTheFtdiAdapterOnlyAndPreselectsTheSavedPort()
+        Using App As New Program("COM9")
+            Dim Ports As String() = App.Ui(Function() App.Terminal.cmbPort.Items.Cast(Of String).ToArray)
+            Assert.Equal({"COM9"}, Ports)
+            Assert.Equal("COM9", App.Ui(Function() App.Terminal.cmbPort.SelectedItem))
+            Assert.True(App.Ui(Function() App.Terminal.btnOpen.Enabled))
+        End Using
+    End Sub
+End Class
