@@ -794,7 +794,7 @@ Public Class frmTerminal
                 ' Analize
                 If TxtData Is Nothing Then
                 Else
-                    SerialData(TxtData)
+                    Me.BeginInvoke(New Action(Of String)(AddressOf SerialData), TxtData)  ' logged on the window's thread
                 End If
             Catch
             End Try
@@ -937,8 +937,8 @@ Public Class frmTerminal
 
                         ' Check RND string
                         iAddrStart = InStr(dataUdp, "RE.mireZa.pl: ")
-                        If dataUdp.Length >= iAddrStart + 12 + 32 Then
-                            randStrSave = dataUdp.Substring(iAddrStart + 12, 32)
+                        If dataUdp.Length >= iAddrStart + 13 + 32 Then
+                            randStrSave = dataUdp.Substring(iAddrStart + 13, 32)
                             If randStrSave = RndStr Then
                                 ' copmbo box is exists ?
                                 If cmbPort.Items.Contains(ipep.Address.ToString) = False Then
@@ -978,7 +978,7 @@ Public Class frmTerminal
                     indx = InStr(TcpBuff, vbCrLf)
                     If indx > 0 Then
                         ' linia
-                        SerialData(TcpBuff.Substring(0, indx))
+                        Me.BeginInvoke(New Action(Of String)(AddressOf SerialData), TcpBuff.Substring(0, indx))  ' logged on the window's thread
                         TcpBuff = TcpBuff.Substring(indx + 1)
                     End If
                 Loop While indx > 0

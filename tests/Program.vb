@@ -19,7 +19,7 @@ Public Class Program
     End Sub
 
     Public Sub New(Optional ByVal port As String = "")
-        valraBex.My.MySettings.Default.SsdpAddr = "127.0.0.1"
+        valraBex.My.MySettings.Default("SsdpAddr") = "127.0.0.1"
         valraBex.My.MySettings.Default.port = port
         UiThread = New Threading.Thread(Sub() GetType(valraBex.frmTerminal).Assembly.EntryPoint.Invoke(Nothing, {New String() {}}))
         UiThread.SetApartmentState(Threading.ApartmentState.STA)
@@ -41,6 +41,29 @@ Public Class Program
 
     Public Sub Ui(ByVal code As Action)
         Terminal.EndInvoke(Terminal.BeginInvoke(code))
+    End Sub
+
+    ' The log: "type|data" a row
+    Public Function Rows() As String()
+        Return Ui(Function() Terminal.lsvFrame.Items.Cast(Of ListViewItem).Select(Function(r) r.SubItems(1).Text & "|" & r.SubItems(2).Text).ToArray)
+    End Function
+
+    ' Opens the gateway once discovery has preselected it (the saved port is 127.0.0.1)
+    Public Sub OpenGateway()
+        StandIn.WaitFor(Function() "127.0.0.1".Equals(Ui(Function() Terminal.cmbPort.SelectedItem)))
+        Ui(Sub() Terminal.btnOpen.PerformClick())
+    End Sub
+
+    Public Sub Execute(ByVal command As String)
+        Ui(Sub()
+               Terminal.cmbCommand.SelectedItem = command
+               Terminal.btnExecute.PerformClick()
+           End Sub)
+    End Sub
+
+    ' Raises a control's protected On... method, as a click of the user does
+    Public Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+        target.GetType.GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {e})
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

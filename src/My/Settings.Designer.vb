@@ -188,16 +188,13 @@ Namespace My
             End Set
         End Property
         
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("239.255.255.250")>  _
-        Public Property SsdpAddr() As String
+        Public ReadOnly Property SsdpAddr() As String
             Get
                 Return CType(Me("SsdpAddr"),String)
             End Get
-            Set
-                Me("SsdpAddr") = value
-            End Set
         End Property
     End Class
 End Namespace
