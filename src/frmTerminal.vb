@@ -383,6 +383,8 @@ Public Class frmTerminal
                     MsgBox("Can not connect to mireZa-LAN !", vbOKOnly Or vbCritical)
                 End Try
             End If
+            ' preferred port
+            If btnOpen.Text = "Close" Then My.Settings.port = cmbPort.SelectedItem
 
         Else
             ' ZAMKNIECIE COM

@@ -2,6 +2,7 @@
 ' It answers the SSDP discovery on UDP 127.0.0.1:1900 and the dongle's HCI text lines on
 ' TCP 127.0.0.1:5500, computing each answer from what it receives.
 ' Run: mono Gateway.exe KEY   (KEY: the AES key of the discovery answer)
+' or:  mono Gateway.exe --register COMn   (lists COMn in the registry as an FTDI adapter, then ends)
 Module Gateway
     Private Key As String
     Private ReadOnly OwnAddr As String = "001BDC0A0B01"          ' addresses as shown, high byte first
@@ -21,6 +22,10 @@ Module Gateway
         {&HE, {"D3D48371BB0411E3A5E20800200C9A66", "0000"}}}
 
     Sub Main(ByVal args As String())
+        If args(0) = "--register" Then
+            Register(args(1))
+            Return
+        End If
         Key = args(0)
         Dim Listener As New TcpListener(IPAddress.Loopback, 5500)
         Listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
@@ -34,6 +39,13 @@ Module Gateway
             Dim SessionThread As New Thread(AddressOf Session.Run) With {.IsBackground = True}
             SessionThread.Start()
         Loop
+    End Sub
+
+    ' The entry of the FTDI driver: Enum\FTDIBUS\VID_0403+PID_6015+<serial>\0000\Device Parameters\PortName
+    Private Sub Register(ByVal port As String)
+        Using Parameters As RegistryKey = Registry.LocalMachine.CreateSubKey("SYSTEM\CurrentControlSet\Enum\FTDIBUS\VID_0403+PID_6015+SB" & port & "A\0000\Device Parameters")
+            Parameters.SetValue("PortName", port)
+        End Using
     End Sub
 
     ' Discovery: the answer is the challenge encrypted with the key (AES-128 ECB)

@@ -5,22 +5,24 @@
 Public Class Program
     Implements IDisposable
 
-    Private Shared RegistryDir As String
+    Public Shared ReadOnly RegistryDir As String
     Private ReadOnly UiThread As Threading.Thread
     Public ReadOnly Terminal As valraBex.frmTerminal
 
     ' The adapters in a private registry: FTDI 0403/6015 on COM9, another VID/PID on COM8
     Shared Sub New()
-        RegistryDir = IO.Path.Combine(IO.Path.GetTempPath(), "valraBex.Tests." & Process.GetCurrentProcess.Id)
+        RegistryDir = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry")
+        If IO.Directory.Exists(RegistryDir) Then IO.Directory.Delete(RegistryDir, True)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", RegistryDir)
         Dim Base As String = "SYSTEM\CurrentControlSet\Enum\"
         Registry.LocalMachine.CreateSubKey(Base & "FTDIBUS\VID_0403+PID_6015+FT1A2B3CA\0000\Device Parameters").SetValue("PortName", "COM9")
         Registry.LocalMachine.CreateSubKey(Base & "USB\VID_10C4&PID_EA60\0001\Device Parameters").SetValue("PortName", "COM8")
     End Sub
 
+    ' port: the saved port, Nothing to keep it
     Public Sub New(Optional ByVal port As String = "")
         valraBex.My.MySettings.Default("SsdpAddr") = "127.0.0.1"
-        valraBex.My.MySettings.Default.port = port
+        If port IsNot Nothing Then valraBex.My.MySettings.Default.port = port
         UiThread = New Threading.Thread(Sub() GetType(valraBex.frmTerminal).Assembly.EntryPoint.Invoke(Nothing, {New String() {}}))
         UiThread.SetApartmentState(Threading.ApartmentState.STA)
         UiThread.Start()

@@ -39,3 +39,27 @@ Public Class StandIn
         Proc.WaitForExit()
     End Sub
 End Class
+
+' The stand-in adapter: the port listed in the registry by the stand-in's --register, and a pty
+' linked as ./COMn (where Mono opens COMn) that socat bridges to the stand-in's TCP port.
+Public Class SerialAdapter
+    Implements IDisposable
+
+    Private ReadOnly Socat As Process
+    Private ReadOnly Link As String
+
+    Public Sub New(ByVal port As String)
+        Dim Register As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Gateway.exe") & """ --register " & port) With {.UseShellExecute = False}
+        Register.EnvironmentVariables("MONO_REGISTRY_PATH") = Program.RegistryDir
+        Process.Start(Register).WaitForExit()
+        Link = IO.Path.Combine(Environment.CurrentDirectory, port)
+        Socat = Process.Start(New ProcessStartInfo("socat", "PTY,link=" & Link & ",raw,echo=0 TCP:127.0.0.1:5500") With {.UseShellExecute = False})
+        StandIn.WaitFor(Function() IO.File.Exists(Link))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Socat.HasExited Then Socat.Kill()
+        Socat.WaitForExit()
+        IO.File.Delete(Link)
+    End Sub
+End Class

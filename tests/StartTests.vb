@@ -17,7 +17,8 @@ Public Class StartTests
     Public Sub PortListsTheFtdiAdapterOnlyAndPreselectsTheSavedPort()
         Using App As New Program("COM9")
             Dim Ports As String() = App.Ui(Function() App.Terminal.cmbPort.Items.Cast(Of String).ToArray)
-            Assert.Equal({"COM9"}, Ports)
+            Assert.Contains("COM9", Ports)
+            Assert.DoesNotContain("COM8", Ports)
             Assert.Equal("COM9", App.Ui(Function() App.Terminal.cmbPort.SelectedItem))
             Assert.True(App.Ui(Function() App.Terminal.btnOpen.Enabled))
         End Using
