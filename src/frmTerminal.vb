@@ -680,7 +680,7 @@ Public Class frmTerminal
                 Node1.Tag = 434
                 Node1 = trvFrame.Nodes(0).Nodes(2).Nodes.Add(GetUint16(38, "Supervision_Timeout"))
                 Node1.Tag = 438
-                Node1 = trvFrame.Nodes(0).Nodes(2).Nodes.Add(GetHexFrame(42, 2) & "- Master_Clock_Accuracy -> 0x" & GetHexFrame(40, 2))
+                Node1 = trvFrame.Nodes(0).Nodes(2).Nodes.Add(GetHexFrame(42, 2) & "- Master_Clock_Accuracy -> 0x" & GetHexFrame(42, 2))
                 Node1.Tag = 242
             End If
         ElseIf GetHexFrame(0, 4) = "0405" Then

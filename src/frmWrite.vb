@@ -5,11 +5,12 @@ Public Class frmWrite
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         My.Settings.CharacteristicHandle = txtHandle.Text
+        My.Settings.CharacteristicValue = txtValue.Text
         ' Needs at least four hex digits, sent low byte first: "0A1B" becomes "1B0A".
         Dim command As String = "02" + cmbConnection.Text.Substring(2, 2) + cmbConnection.Text.Substring(0, 2)
-        ' Length is the value bytes plus three for the opcode and handle, low byte first: "0102"
-        ' gives 5, written "0500".
-        command = command + ((Len(txtValue.Text) / 2) + 3).ToString("00") + "00"
+        ' Length is the value bytes plus three for the opcode and handle, two hex digits low byte
+        ' first: "0102" gives 5, written "0500"; eight bytes give 11, written "0B00".
+        command = command + CInt((Len(txtValue.Text) / 2) + 3).ToString("X2") + "00"
         command = command + "12"
         ' The handle is byte-swapped the same way as the connection.
         command = command + txtHandle.Text.Substring(2, 2) + txtHandle.Text.Substring(0, 2)

@@ -31,7 +31,7 @@ Public Class DecoderTests
     <InlineData("040F0400010604", " - disconnect -> ", "04 - total length -> 0x04 = 4")>
     <InlineData("043E2902010000010000EEFFC01D02010619FFFFFF00000100D700C2010100536500F10102030405060708C4", "536500F1 -> 0x6553F100 (uint32)  time: 14-11-2023 22:13:20", "0102030405060708 -> 0x0201040306050807 signature")>
     <InlineData("043E2802010000020000EEFFC01C0201061107669A0C200008E2A5E311F8A5C1E5D95603FF0200020A04B0", "669A0C200008E2A5E311F8A5C1E5D956 -> UUID 128 bit", "B0 -> RSSI: -80 dBm")>
-    <InlineData("043E13010040000000010000EEFFC0060000003C0005", "010000EEFFC0 -> addr: C0:FF:EE:00:00:01", "0600 -> 0x0006 (uint16)  Conn_Interval")>
+    <InlineData("043E13010040000000010000EEFFC0060000003C0005", "010000EEFFC0 -> addr: C0:FF:EE:00:00:01", "05- Master_Clock_Accuracy -> 0x05")>
     <InlineData("04050400400016", "4000 -> 0x0040 (uint16)  Connection_Handle", "16 - reason -> 0x16 = 22")>
     Public Sub ClickingARowDecodesEachFrameFamily(ByVal frame As String, ByVal field1 As String, ByVal field2 As String)
         Using App As New Program

@@ -7,6 +7,7 @@ Public Class Program
 
     Public Shared ReadOnly RegistryDir As String
     Private ReadOnly UiThread As Threading.Thread
+    Private Dialog As IAsyncResult
     Public ReadOnly Terminal As valraBex.frmTerminal
 
     ' The adapters in a private registry: FTDI 0403/6015 on COM9, another VID/PID on COM8
@@ -63,12 +64,39 @@ Public Class Program
            End Sub)
     End Sub
 
+    ' Opens a dialog through Execute as the user does; it stays open (modal) until the test closes it
+    Public Function Open(Of T As Form)(ByVal command As String) As T
+        If Dialog IsNot Nothing Then Terminal.EndInvoke(Dialog)     ' the last one has returned
+        Dialog = Terminal.BeginInvoke(Sub()
+                                 Terminal.cmbCommand.SelectedItem = command
+                                 Terminal.btnExecute.PerformClick()
+                             End Sub)
+        Dim Shown As T = Nothing
+        StandIn.WaitFor(Function()
+                            Shown = Application.OpenForms.OfType(Of T).FirstOrDefault
+                            Return Shown IsNot Nothing AndAlso Shown.Visible
+                        End Function)
+        Return Shown
+    End Function
+
+    ' A connection through the gateway stand-in, to the first advertiser
+    Public Sub Connect()
+        Ui(Sub() Terminal.SendCommand("010D2019580290010000010000EEFFC0000600060001003C0000000000"))
+        StandIn.WaitFor(Function() Rows.Any(Function(r) r.StartsWith("Connection complete|")))
+    End Sub
+
     ' Raises a control's protected On... method, as a click of the user does
     Public Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
         target.GetType.GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {e})
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Ui(Sub()
+               For Each Form As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Terminal).ToArray
+                   Form.Close()
+               Next
+           End Sub)
+        If Dialog IsNot Nothing Then Dialog.AsyncWaitHandle.WaitOne(5000)
         Ui(Sub() Terminal.Close())
         UiThread.Join(10000)
     End Sub
