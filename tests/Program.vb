@@ -57,20 +57,22 @@ Public Class Program
         Ui(Sub() Terminal.btnOpen.PerformClick())
     End Sub
 
+    ' Chooses a command and clicks Execute on the program's thread
+    Private Function BeginExecute(ByVal command As String) As IAsyncResult
+        Return Terminal.BeginInvoke(Sub()
+                                        Terminal.cmbCommand.SelectedItem = command
+                                        Terminal.btnExecute.PerformClick()
+                                    End Sub)
+    End Function
+
     Public Sub Execute(ByVal command As String)
-        Ui(Sub()
-               Terminal.cmbCommand.SelectedItem = command
-               Terminal.btnExecute.PerformClick()
-           End Sub)
+        Terminal.EndInvoke(BeginExecute(command))
     End Sub
 
     ' Opens a dialog through Execute as the user does; it stays open (modal) until the test closes it
     Public Function Open(Of T As Form)(ByVal command As String) As T
         If Dialog IsNot Nothing Then Terminal.EndInvoke(Dialog)     ' the last one has returned
-        Dialog = Terminal.BeginInvoke(Sub()
-                                 Terminal.cmbCommand.SelectedItem = command
-                                 Terminal.btnExecute.PerformClick()
-                             End Sub)
+        Dialog = BeginExecute(command)
         Dim Shown As T = Nothing
         StandIn.WaitFor(Function()
                             Shown = Application.OpenForms.OfType(Of T).FirstOrDefault
