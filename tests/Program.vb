@@ -6,12 +6,16 @@ Public Class Program
     Implements IDisposable
 
     Public Shared ReadOnly RegistryDir As String
-    Private ReadOnly UiThread As Threading.Thread
+    Public Shared ReadOnly SettingsDir As String
+    Public ReadOnly UiThread As Threading.Thread
     Private Dialog As IAsyncResult
     Public ReadOnly Terminal As valraBex.frmTerminal
 
-    ' The adapters in a private registry: FTDI 0403/6015 on COM9, another VID/PID on COM8
+    ' The adapters in a private registry: FTDI 0403/6015 on COM9, another VID/PID on COM8;
+    ' the saved user settings in a private folder
     Shared Sub New()
+        SettingsDir = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "settings")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", SettingsDir)
         RegistryDir = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry")
         If IO.Directory.Exists(RegistryDir) Then IO.Directory.Delete(RegistryDir, True)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", RegistryDir)
@@ -22,9 +26,13 @@ Public Class Program
 
     ' port: the saved port, Nothing to keep it
     Public Sub New(Optional ByVal port As String = "")
-        valraBex.My.MySettings.Default("SsdpAddr") = "127.0.0.1"
-        If port IsNot Nothing Then valraBex.My.MySettings.Default.port = port
-        UiThread = New Threading.Thread(Sub() GetType(valraBex.frmTerminal).Assembly.EntryPoint.Invoke(Nothing, {New String() {}}))
+        UiThread = New Threading.Thread(Sub()
+                                            ' as in a new process, the first use of My.Settings joins its save on exit to this thread's My.Application
+                                            GetType(valraBex.My.MySettings).GetField("addedHandler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, False)
+                                            valraBex.My.MySettings.Default("SsdpAddr") = "127.0.0.1"
+                                            If port IsNot Nothing Then valraBex.My.MySettings.Default.port = port
+                                            GetType(valraBex.frmTerminal).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
+                                        End Sub)
         UiThread.SetApartmentState(Threading.ApartmentState.STA)
         UiThread.Start()
         Dim Waited As Stopwatch = Stopwatch.StartNew
@@ -93,6 +101,7 @@ Public Class Program
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If Not UiThread.IsAlive Then Return
         Ui(Sub()
                For Each Form As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Terminal).ToArray
                    Form.Close()

@@ -23,4 +23,18 @@ Public Class StartTests
             Assert.True(App.Ui(Function() App.Terminal.btnOpen.Enabled))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ClosingTheWindowEndsTheProgramAndSavesTheSettings()
+        If IO.Directory.Exists(Program.SettingsDir) Then IO.Directory.Delete(Program.SettingsDir, True)
+        Dim Saved As valraBex.My.MySettings = valraBex.My.MySettings.Default
+        Saved.Reload()
+        Using Gateway As New StandIn, App As New Program("127.0.0.1")
+            App.OpenGateway()
+            App.Ui(Sub() App.Terminal.Close())
+            Assert.True(App.UiThread.Join(10000))
+        End Using
+        Saved.Reload()
+        Assert.Equal({"127.0.0.1", "0000"}, {Saved.port, Saved.CharacteristicHandle})
+    End Sub
 End Class
