@@ -164,11 +164,11 @@ Public Class frmConnect
         txtMaxLength.Text = RestoreValueHex(txtMaxLength.Text)
     End Sub
 
-    Private Sub txtMinLength_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMinLength.KeyPress
+    Private Sub txtMinLength_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMinLength.KeyPress, GroupBox7.KeyPress
         e.Handled = NoAscii(e.KeyChar)
     End Sub
 
-    Private Sub txtMinLength_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMinLength.LostFocus
+    Private Sub txtMinLength_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMinLength.LostFocus, GroupBox7.LostFocus
         txtMinLength.Text = RestoreValueHex(txtMinLength.Text)
     End Sub
     

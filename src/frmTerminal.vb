@@ -564,30 +564,30 @@ Public Class frmTerminal
         ElseIf evnt = "040F0400010D" Then   ' LE create connection event
             Node1 = trvFrame.Nodes.Add("04 - HCI packet indicator: 0x04 EVENT (Core_V4.0.pdf: Volume 2 Part E, Section 5.4)")
             Node1.Tag = 200
-            Node1 = trvFrame.Nodes(0).Nodes.Add("0E - event code = 0x0E -> Command Complete")
+            Node1 = trvFrame.Nodes(0).Nodes.Add("0F - event code = 0x0F -> Command Status")
             Node1.Tag = 202
             Node1 = trvFrame.Nodes(0).Nodes.Add(GetLenFrame(4, "total length"))
             Node1.Tag = 204
-            Node1 = trvFrame.Nodes(0).Nodes.Add("01 - Num_HCI_Command_Packet")
+            Node1 = trvFrame.Nodes(0).Nodes.Add(GetStatusFrame(6))
             Node1.Tag = 206
-            Node1 = trvFrame.Nodes(0).Nodes.Add(GetOpCodeFrame(8, "create connection"))
-            Node1.Tag = 408
-            Node1 = trvFrame.Nodes(0).Nodes.Add(GetLenFrame(12, "Return_Parameters"))
-            Node1.Tag = 212
+            Node1 = trvFrame.Nodes(0).Nodes.Add("01 - Num_HCI_Command_Packet")
+            Node1.Tag = 208
+            Node1 = trvFrame.Nodes(0).Nodes.Add(GetOpCodeFrame(10, "create connection"))
+            Node1.Tag = 410
 
         ElseIf evnt = "040F04000106" Then   ' disconnect - LE create connection
             Node1 = trvFrame.Nodes.Add("04 - HCI packet indicator: 0x04 EVENT (Core_V4.0.pdf: Volume 2 Part E, Section 5.4)")
             Node1.Tag = 200
-            Node1 = trvFrame.Nodes(0).Nodes.Add("0E - event code = 0x0E -> Command Complete")
+            Node1 = trvFrame.Nodes(0).Nodes.Add("0F - event code = 0x0F -> Command Status")
             Node1.Tag = 202
             Node1 = trvFrame.Nodes(0).Nodes.Add(GetLenFrame(4, "total length"))
             Node1.Tag = 204
-            Node1 = trvFrame.Nodes(0).Nodes.Add("01 - Num_HCI_Command_Packet")
+            Node1 = trvFrame.Nodes(0).Nodes.Add(GetStatusFrame(6))
             Node1.Tag = 206
-            Node1 = trvFrame.Nodes(0).Nodes.Add(GetOpCodeFrame(8, "disconnect"))
-            Node1.Tag = 408
-            Node1 = trvFrame.Nodes(0).Nodes.Add(GetLenFrame(12, "Return_Parameters"))
-            Node1.Tag = 212
+            Node1 = trvFrame.Nodes(0).Nodes.Add("01 - Num_HCI_Command_Packet")
+            Node1.Tag = 208
+            Node1 = trvFrame.Nodes(0).Nodes.Add(GetOpCodeFrame(10, "disconnect"))
+            Node1.Tag = 410
         End If
 
         If GetHexFrame(0, 4) = "043E" Then      ' evnt

@@ -27,8 +27,8 @@ Public Class DecoderTests
     <InlineData("0240000A00090803005365", "0300 -> 0x0003 (uint16)  handle", "5365 - value")>
     <InlineData("040E04010C2000", "0C20 - Scan on/off -> OCF: 0x000C; OGF: 0x08", "00 - Return_Parameters -> 0x00 = 0")>
     <InlineData("040E0A01091000010B0ADC1B00", "00 -> command succeeded", "010B0ADC1B00 -> addr: 00:1B:DC:0A:0B:01")>
-    <InlineData("040F0400010D20", " - create connection -> ", "04 - total length -> 0x04 = 4")>
-    <InlineData("040F0400010604", " - disconnect -> ", "04 - total length -> 0x04 = 4")>
+    <InlineData("040F0400010D20", "0F - event code = 0x0F -> Command Status", "0D20 - create connection -> OCF: 0x000D; OGF: 0x08")>
+    <InlineData("040F0400010604", "0F - event code = 0x0F -> Command Status", "0604 - disconnect -> OCF: 0x0006; OGF: 0x01")>
     <InlineData("043E2902010000010000EEFFC01D02010619FFFFFF00000100D700C2010100536500F10102030405060708C4", "536500F1 -> 0x6553F100 (uint32)  time: 14-11-2023 22:13:20", "0102030405060708 -> 0x0201040306050807 signature")>
     <InlineData("043E2802010000020000EEFFC01C0201061107669A0C200008E2A5E311F8A5C1E5D95603FF0200020A04B0", "669A0C200008E2A5E311F8A5C1E5D956 -> UUID 128 bit", "B0 -> RSSI: -80 dBm")>
     <InlineData("043E13010040000000010000EEFFC0060000003C0005", "010000EEFFC0 -> addr: C0:FF:EE:00:00:01", "05- Master_Clock_Accuracy -> 0x05")>

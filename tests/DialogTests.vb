@@ -36,7 +36,7 @@ Public Class DialogTests
             Dim Dialog As valraBex.frmConnect = App.Open(Of valraBex.frmConnect)("Create connection ...")
             Dim Rejected As Boolean() = App.Ui(Function()
                                                    Dim Result As New List(Of Boolean) From {KeyRejected(Dialog.txtMinLength, "g"c), KeyRejected(Dialog.txtMinLength, "a"c),
-                                                       KeyRejected(Dialog.txtMinLength, "F"c), KeyRejected(Dialog.txtMinLength, "7"c), KeyRejected(Dialog.txtMinLength, ChrW(8))}
+                                                       KeyRejected(Dialog.txtMinLength, "F"c), KeyRejected(Dialog.txtMinLength, "7"c), KeyRejected(Dialog.txtMinLength, ChrW(8)), KeyRejected(Dialog.GroupBox7, "g"c)}
                                                    Dialog.cmbAddr.Text = "AB"
                                                    Result.AddRange({KeyRejected(Dialog.cmbAddr, "C"c), KeyRejected(Dialog.cmbAddr, ":"c)})
                                                    Dialog.cmbAddr.Text = "AB:"
@@ -45,13 +45,16 @@ Public Class DialogTests
                                                    Result.Add(KeyRejected(Dialog.cmbAddr, "6"c))
                                                    Return Result.ToArray
                                                End Function)
-            Assert.Equal({True, False, False, False, False, True, False, False, True, True}, Rejected)
-            Dim Padded As String = App.Ui(Function()
-                                              Dialog.txtMinLength.Text = "3c"
-                                              Program.Raise(Dialog.txtMinLength, "OnLostFocus", EventArgs.Empty)
-                                              Return Dialog.txtMinLength.Text
-                                          End Function)
-            Assert.Equal("003C", Padded)
+            Assert.Equal({True, False, False, False, False, True, True, False, False, True, True}, Rejected)
+            Dim Padded As String() = App.Ui(Function()
+                                                Dialog.txtMinLength.Text = "3c"
+                                                Program.Raise(Dialog.txtMinLength, "OnLostFocus", EventArgs.Empty)
+                                                Dim Field As String = Dialog.txtMinLength.Text
+                                                Dialog.txtMinLength.Text = "5"
+                                                Program.Raise(Dialog.GroupBox7, "OnLostFocus", EventArgs.Empty)
+                                                Return {Field, Dialog.txtMinLength.Text}
+                                            End Function)
+            Assert.Equal({"003C", "0005"}, Padded)
             ' "Bad device address !" stays open (modal) until the test closes it
             Dialog.BeginInvoke(Sub()
                                    Dialog.cmbAddr.Text = "AB:CD:EF:01:23"
