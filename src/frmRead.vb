@@ -61,7 +61,8 @@ Public Class frmRead
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        ' A list item must be selected. With SelectedIndex at -1, Uuid(-1) throws.
+        ' A list item must be selected: with none (SelectedIndex -1) OK sends nothing.
+        If cmbUuid.SelectedIndex < 0 Then Exit Sub
         Debug.Print(cmbUuid.SelectedIndex)
         Debug.Print(Uuid(cmbUuid.SelectedIndex))
         Dim Command As String
@@ -69,6 +70,9 @@ Public Class frmRead
         ' The connection handle is sent low byte first, so "0040" becomes "4000". The text needs
         ' at least 4 characters, or Substring throws.
         Command = Command & cmbConnection.Text.Substring(2, 2) & cmbConnection.Text.Substring(0, 2)
+        ' Shorter handles are padded to four digits, as the other dialogs pad their fields.
+        txtStartHandle.Text = txtStartHandle.Text.PadLeft(4, "0"c)
+        txtStopHandle.Text = txtStopHandle.Text.PadLeft(4, "0"c)
 
         ' A 4-character entry is a 16-bit UUID. The length field 0700 is 7 little-endian: opcode,
         ' two handles and a 2-byte UUID.
@@ -123,6 +127,14 @@ Public Class frmRead
         End If
     End Sub
 
+
+    Private Sub cmbConnection_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbConnection.TextChanged
+        If Len(cmbConnection.Text) = 4 Then
+            btnOk.Enabled = True
+        Else
+            btnOk.Enabled = False
+        End If
+    End Sub
 
     Private Sub frmRead_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 

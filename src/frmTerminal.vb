@@ -33,7 +33,7 @@ Public Class frmTerminal
         End If
         'UDP close
         UDP_In.Close()
-        ThreadReceiveUdp.Abort()
+        If Not IsNothing(ThreadReceiveUdp) Then ThreadReceiveUdp.Abort()
         ' Abort serial thread
         If Not IsNothing(ComThread) Then ComThread.Abort()
         ' Abort TCP thread
@@ -506,7 +506,7 @@ Public Class frmTerminal
             Node1 = trvFrame.Nodes.Add(GetUint16(2, "Connection handle"))
             Node1.Tag = 402
             Node1 = trvFrame.Nodes.Add(GetUint16(6, "Total length"))
-            Node1.Tag = 402
+            Node1.Tag = 406
             cmd = GetHexFrame(10, 2)
             If cmd = "08" Then
                 Node1 = trvFrame.Nodes.Add("08 -> PDU Attribute Op Code = 0x08 -> Read By Type Request")
@@ -794,11 +794,13 @@ Public Class frmTerminal
                 Dim TxtData As String
                 TxtData = Serial.ReadLine
                 ' Analize
-                If TxtData Is Nothing Then
+                If TxtData = "" Then
+                    Exit Do     ' nothing read, not even the end of a line: the port is gone
                 Else
                     Me.BeginInvoke(New Action(Of String)(AddressOf SerialData), TxtData)  ' logged on the window's thread
                 End If
             Catch
+                Exit Do     ' the port is closed or failed
             End Try
         Loop
     End Sub
@@ -806,7 +808,7 @@ Public Class frmTerminal
     ' Ssdp send
     Private Sub SsdpSend()
         Dim dArray() As Byte
-        Dim UDP_Out As New UdpClient(1500)
+        Dim UDP_Out As UdpClient = Nothing
         Dim cnt1 As Integer
         Dim rndPswd As String
         Dim str As String
@@ -831,6 +833,7 @@ Public Class frmTerminal
 
         dArray = System.Text.Encoding.Default.GetBytes(str)
         Try
+            UDP_Out = New UdpClient(1500)
             UDP_Out.Connect(IPAddress.Parse(My.Settings.SsdpAddr), 1900)
             UDP_Out.Send(dArray, dArray.Length)
             UDP_Out.Close()
@@ -863,7 +866,7 @@ Public Class frmTerminal
             ThreadReceiveUdp = New Thread(AddressOf ReceiveUDP)
             ThreadReceiveUdp.Start()
         Catch ex As Exception
-
+            If Not IsNothing(UDP_Out) Then UDP_Out.Close()
         End Try
 
 
@@ -933,7 +936,7 @@ Public Class frmTerminal
 
                     ' scan Name
                     iAddrStart = InStr(dataUdp, "MYNAME:")
-                    iAddrEnd = InStr(iAddrStart, dataUdp, vbCrLf)
+                    If iAddrStart > 0 Then iAddrEnd = InStr(iAddrStart, dataUdp, vbCrLf)
                     If (iAddrStart > 0) And (iAddrEnd - iAddrStart > 7) Then
                         statusName = Mid(dataUdp, iAddrStart + 7, iAddrEnd - iAddrStart - 7)
 
@@ -942,17 +945,21 @@ Public Class frmTerminal
                         If dataUdp.Length >= iAddrStart + 13 + 32 Then
                             randStrSave = dataUdp.Substring(iAddrStart + 13, 32)
                             If randStrSave = RndStr Then
-                                ' copmbo box is exists ?
-                                If cmbPort.Items.Contains(ipep.Address.ToString) = False Then
-                                    ' Add device to combo box
-                                    cmbPort.Items.Add(ipep.Address.ToString)
-                                    ' Select prefered device
-                                    If ipep.Address.ToString = My.Settings.port Then cmbPort.SelectedItem = My.Settings.port
-                                    If cmbPort.SelectedItem = "" Then
-                                        btnOpen.Enabled = True
-                                        cmbPort.SelectedItem = ipep.Address.ToString
-                                    End If
-                                End If
+                                Dim gateway As String = ipep.Address.ToString
+                                ' listed on the window's thread
+                                Me.BeginInvoke(Sub()
+                                                   ' copmbo box is exists ?
+                                                   If cmbPort.Items.Contains(gateway) = False Then
+                                                       ' Add device to combo box
+                                                       cmbPort.Items.Add(gateway)
+                                                       ' Select prefered device
+                                                       If gateway = My.Settings.port Then cmbPort.SelectedItem = My.Settings.port
+                                                       If cmbPort.SelectedItem = "" Then
+                                                           btnOpen.Enabled = True
+                                                           cmbPort.SelectedItem = gateway
+                                                       End If
+                                                   End If
+                                               End Sub)
                             End If
                         End If
                     End If
@@ -972,6 +979,8 @@ Public Class frmTerminal
         Try
             Do While ns.CanRead
                 bytesRead = Tcp.GetStream.Read(buff, 0, Tcp.ReceiveBufferSize)
+                ' 0: the gateway closed the connection; Close closes this end
+                If bytesRead = 0 Then Exit Sub
                 ' Convert the incoming message to ASCII.
                 TcpBuff &= System.Text.Encoding.ASCII.GetString(buff, 0, bytesRead)
 

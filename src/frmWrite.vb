@@ -4,6 +4,8 @@ Public Class frmWrite
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        ' A shorter handle is padded to four digits, as the other dialogs pad their fields.
+        txtHandle.Text = txtHandle.Text.PadLeft(4, "0"c)
         My.Settings.CharacteristicHandle = txtHandle.Text
         My.Settings.CharacteristicValue = txtValue.Text
         ' Needs at least four hex digits, sent low byte first: "0A1B" becomes "1B0A".
@@ -30,6 +32,10 @@ Public Class frmWrite
         If Len(cmbConnection.Text) = 4 Then btnOk.Enabled = True Else btnOk.Enabled = False
         txtHandle.Text = My.Settings.CharacteristicHandle
         txtValue.Text = My.Settings.CharacteristicValue
+    End Sub
+
+    Private Sub cmbConnection_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbConnection.TextChanged
+        If Len(cmbConnection.Text) = 4 Then btnOk.Enabled = True Else btnOk.Enabled = False
     End Sub
     ''' <summary>
     ''' True means reject the key; control keys pass so Backspace still works.

@@ -97,9 +97,20 @@ Public Class DialogTests
         Using Gateway As New StandIn, App As New Program("127.0.0.1")
             App.OpenGateway()
             App.Connect()
+            Dim Dialog As valraBex.frmRead = App.Open(Of valraBex.frmRead)("Read by type ...")
+            Dim Shown As Boolean() = App.Ui(Function()
+                                                Dialog.cmbConnection.Text = "004"
+                                                Dim ThreeDigits As Boolean = Dialog.btnOk.Enabled
+                                                Dialog.cmbConnection.Text = "0040"
+                                                Dialog.btnOk.PerformClick()     ' no UUID chosen
+                                                Return {ThreeDigits, Dialog.btnOk.Enabled, Dialog.Visible}
+                                            End Function)
+            Assert.Equal({False, True, True}, Shown)
+            Assert.DoesNotContain(App.Rows, Function(r) r.StartsWith("Read by type|"))
+            App.Ui(Sub() Dialog.btnCancel.PerformClick())
             For Each Read As String() In {({"UUID_DEVICE_NAME", "0240000700080100FFFF002A", "?|0240000A0009080300" & "53656E736F72<CR>"}),
                                           ({"UUID_SENSOR_CHARACTERISTIC", "0240001500080100FFFF669A0C200008E2A5E31104BB7183D4D3", "?|024000060009040E000000<CR>"})}
-                Dim Dialog As valraBex.frmRead = App.Open(Of valraBex.frmRead)("Read by type ...")
+                Dialog = App.Open(Of valraBex.frmRead)("Read by type ...")
                 App.Ui(Sub()
                            Dialog.cmbUuid.SelectedItem = Read(0)
                            Dialog.btnOk.PerformClick()
@@ -114,8 +125,18 @@ Public Class DialogTests
     Public Sub WriteByHandleSendsTheHexLengthAndRemembersHandleAndValue()
         Using Gateway As New StandIn, App As New Program("127.0.0.1")
             App.OpenGateway()
-            App.Connect()
             Dim Dialog As valraBex.frmWrite = App.Open(Of valraBex.frmWrite)("Write by handle ...")
+            Dim Enabled As Boolean() = App.Ui(Function()
+                                                  Dim Before As Boolean = Dialog.btnOk.Enabled
+                                                  Dialog.cmbConnection.Text = "0040"
+                                                  Dim Typed As Boolean = Dialog.btnOk.Enabled
+                                                  Dialog.cmbConnection.Text = "004"
+                                                  Return {Before, Typed, Dialog.btnOk.Enabled}
+                                              End Function)
+            Assert.Equal({False, True, False}, Enabled)
+            App.Ui(Sub() Dialog.btnCancel.PerformClick())
+            App.Connect()
+            Dialog = App.Open(Of valraBex.frmWrite)("Write by handle ...")
             App.Ui(Sub()
                        Dialog.txtHandle.Text = "000E"
                        Dialog.txtValue.Text = "0102"
@@ -126,6 +147,7 @@ Public Class DialogTests
             Dialog = App.Open(Of valraBex.frmWrite)("Write by handle ...")
             Assert.Equal({"000E", "0102"}, App.Ui(Function() {Dialog.txtHandle.Text, Dialog.txtValue.Text}))
             App.Ui(Sub()
+                       Dialog.txtHandle.Text = "E"
                        Dialog.txtValue.Text = "0102030405060708"
                        Dialog.btnOk.PerformClick()
                    End Sub)

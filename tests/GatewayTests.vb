@@ -7,8 +7,11 @@ Public Class GatewayTests
             Threading.Thread.Sleep(500)
             Assert.DoesNotContain("127.0.0.1", App.Ui(Function() App.Terminal.cmbPort.Items.Cast(Of String).ToArray))
         End Using
-        Using Gateway As New StandIn, App As New Program
-            StandIn.WaitFor(Function() App.Ui(Function() App.Terminal.cmbPort.Items.Contains("127.0.0.1")))
+        ' the answer changes Port on the window's thread
+        Dim Threads As New List(Of Threading.Thread)
+        Using Gateway As New StandIn, App As New Program("127.0.0.1", Sub(Terminal) AddHandler Terminal.cmbPort.SelectedIndexChanged, Sub() Threads.Add(Threading.Thread.CurrentThread))
+            StandIn.WaitFor(Function() "127.0.0.1".Equals(App.Ui(Function() App.Terminal.cmbPort.SelectedItem)))
+            Assert.All(Threads, Sub(Thread) Assert.Same(App.UiThread, Thread))
         End Using
     End Sub
 
@@ -21,6 +24,18 @@ Public Class GatewayTests
             Assert.False(App.Ui(Function() App.Terminal.cmbPort.Enabled))
             App.Ui(Sub() App.Terminal.btnOpen.PerformClick())
             Assert.True(App.Ui(Function() App.Terminal.cmbPort.Enabled))
+            Assert.Equal("Open", App.Ui(Function() App.Terminal.btnOpen.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WhenTheGatewayDropsTheConnectionTheReaderEndsAndCloseStillWorks()
+        Using Gateway As New StandIn, App As New Program("127.0.0.1")
+            App.OpenGateway()
+            StandIn.WaitFor(Function() App.Rows.Contains("Command complete|040E0401030C00<CR>"))
+            Gateway.Dispose()
+            StandIn.WaitFor(Function() Not App.Reader("TcpThread").IsAlive)
+            App.Ui(Sub() App.Terminal.btnOpen.PerformClick())
             Assert.Equal("Open", App.Ui(Function() App.Terminal.btnOpen.Text))
         End Using
     End Sub

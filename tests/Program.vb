@@ -24,13 +24,14 @@ Public Class Program
         Registry.LocalMachine.CreateSubKey(Base & "USB\VID_10C4&PID_EA60\0001\Device Parameters").SetValue("PortName", "COM8")
     End Sub
 
-    ' port: the saved port, Nothing to keep it
-    Public Sub New(Optional ByVal port As String = "")
+    ' port: the saved port, Nothing to keep it; beforeLoad: runs on the window before it loads
+    Public Sub New(Optional ByVal port As String = "", Optional ByVal beforeLoad As Action(Of valraBex.frmTerminal) = Nothing)
         UiThread = New Threading.Thread(Sub()
                                             ' as in a new process, the first use of My.Settings joins its save on exit to this thread's My.Application
                                             GetType(valraBex.My.MySettings).GetField("addedHandler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, False)
                                             valraBex.My.MySettings.Default("SsdpAddr") = "127.0.0.1"
                                             If port IsNot Nothing Then valraBex.My.MySettings.Default.port = port
+                                            If beforeLoad IsNot Nothing Then beforeLoad(valraBex.My.MyProject.Forms.frmTerminal)
                                             GetType(valraBex.frmTerminal).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
                                         End Sub)
         UiThread.SetApartmentState(Threading.ApartmentState.STA)
@@ -57,6 +58,11 @@ Public Class Program
     ' The log: "type|data" a row
     Public Function Rows() As String()
         Return Ui(Function() Terminal.lsvFrame.Items.Cast(Of ListViewItem).Select(Function(r) r.SubItems(1).Text & "|" & r.SubItems(2).Text).ToArray)
+    End Function
+
+    ' A reader thread of the window: "ComThread" or "TcpThread"
+    Public Function Reader(ByVal name As String) As Threading.Thread
+        Return GetType(valraBex.frmTerminal).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Terminal)
     End Function
 
     ' Opens the gateway once discovery has preselected it (the saved port is 127.0.0.1)

@@ -21,4 +21,16 @@ Public Class SerialTests
             End Using
         End Using
     End Sub
+
+    <Fact>
+    Public Sub UnpluggingTheAdapterEndsTheReaderAndCloseStillWorks()
+        Using Gateway As New StandIn, Adapter As New SerialAdapter("COM7"), App As New Program("COM7")
+            App.Ui(Sub() App.Terminal.btnOpen.PerformClick())
+            Assert.Equal("Close", App.Ui(Function() App.Terminal.btnOpen.Text))
+            Adapter.Dispose()
+            StandIn.WaitFor(Function() Not App.Reader("ComThread").IsAlive)
+            App.Ui(Sub() App.Terminal.btnOpen.PerformClick())
+            Assert.Equal("Open", App.Ui(Function() App.Terminal.btnOpen.Text))
+        End Using
+    End Sub
 End Class

@@ -35,7 +35,7 @@ Public Class StandIn
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Proc.Kill()
+        If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
     End Sub
 End Class

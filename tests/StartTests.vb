@@ -25,6 +25,19 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub WithTheDiscoveryPortTakenTheWindowStillGetsItsCommandsAndCloses()
+        ' another program holds UDP port 1500, so discovery fails
+        Using OtherProgram As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Dgram, Net.Sockets.ProtocolType.Udp) With {.ExclusiveAddressUse = True}
+            OtherProgram.Bind(New Net.IPEndPoint(Net.IPAddress.Any, 1500))
+            Using App As New Program
+                Assert.Equal(7, App.Ui(Function() App.Terminal.cmbCommand.Items.Count))
+                App.Ui(Sub() App.Terminal.Close())
+                Assert.True(App.UiThread.Join(10000))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ClosingTheWindowEndsTheProgramAndSavesTheSettings()
         If IO.Directory.Exists(Program.SettingsDir) Then IO.Directory.Delete(Program.SettingsDir, True)
         Dim Saved As valraBex.My.MySettings = valraBex.My.MySettings.Default
