@@ -41,7 +41,7 @@ Public Class frmTerminal
     End Sub
 
     ' Load window
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTerminal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Result As Collection
         Debug.Print("Load")
 
@@ -53,8 +53,8 @@ Public Class frmTerminal
         cmbCommand.DropDownStyle = ComboBoxStyle.DropDownList
 
         Result = USBPortEnumerator.GetCOMPortNumberForUSBDevice("0403", "6015")
-        For Each objer In Result
-            cmbPort.Items.Add(objer)
+        For Each PortName In Result
+            cmbPort.Items.Add(PortName)
         Next
 
         ' preferred port
@@ -302,7 +302,7 @@ Public Class frmTerminal
     End Function
 
     ' resize
-    Private Sub Form1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmTerminal_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         SplitContainer1.Width = Me.Width - 6
 
         lsvFrame.Width = SplitContainer1.Panel1.Width - 6
@@ -708,7 +708,7 @@ Public Class frmTerminal
     End Sub
 
     ' Shown window
-    Private Sub Form1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmTerminal_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         SplitContainer1.Width = Me.Width - 6
         SplitContainer1.Height = Me.Height - 36
 
