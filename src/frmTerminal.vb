@@ -874,30 +874,12 @@ Public Class frmTerminal
 
     ' Szyfrowanie AES 128 bitów (ECB)
     Private Function AesPswd(ByVal data() As Byte, ByVal keystr As String) As Byte()
-        Dim b() As Byte, b2() As Byte, e() As Byte
+        Dim b() As Byte, e(15) As Byte
 
 
         ' Przygotowanie wszystkiego
-        Dim key(15) As Byte
+        Dim key() As Byte
 
-        ReDim b2(16 - 1)
-        b2(0) = 0
-        b2(1) = 0
-        b2(2) = 0
-        b2(3) = 0
-        b2(4) = 0
-        b2(5) = 0
-        b2(6) = 0
-        b2(7) = 0
-        b2(8) = 0
-        b2(9) = 0
-        b2(10) = 0
-        b2(11) = 0
-        b2(12) = 0
-        b2(13) = 0
-        b2(14) = 0
-        b2(15) = 0
-        e = b2
         ReDim b(15)
         Dim tmpCipher As RijndaelManaged = New RijndaelManaged
 
