@@ -88,9 +88,9 @@ Public Class frmConnect
         End If
 
         Select Case key
-            Case Chr(65) To Chr(70)
+            Case "A"c To "F"c
                 Return False
-            Case Chr(97) To Chr(102)
+            Case "a"c To "f"c
                 Return False
             Case Else
                 Return True
