@@ -1,5 +1,4 @@
 Public Class frmDisconnect
-    'Private Helpers
     Private Function NoAscii(ByVal key As Char) As Boolean
         ' True means reject the key. Control keys pass so Backspace still works.
         Return Not (Char.IsControl(key) Or Char.IsDigit(key) Or (key >= "A"c AndAlso key <= "F"c) Or (key >= "a"c AndAlso key <= "f"c))
@@ -10,11 +9,10 @@ Public Class frmDisconnect
         Do Until Len(text) >= 4
             text = "0" & text
         Loop
-        Return (text).ToUpper
+        Return text.ToUpper
     End Function
 
 
-    'Form Events
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
@@ -38,12 +36,12 @@ Public Class frmDisconnect
     End Sub
 
     Private Sub frmDisconnect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim tmp As Integer
+        Dim i As Integer
 
         ' The collection is indexed from 1.
-        For tmp = 1 To frmTerminal.collConnections.Count
-            cmbHandle.Items.Add(frmTerminal.collConnections.Item(tmp))
-        Next tmp
+        For i = 1 To frmTerminal.collConnections.Count
+            cmbHandle.Items.Add(frmTerminal.collConnections.Item(i))
+        Next i
 
         cmbHandle.Text = frmTerminal.lastConnection
 

@@ -113,7 +113,7 @@ Public Class frmRead
 
         End If
         ' Only the log line gets "<CR>"; SendCommand receives the bare hex string.
-        frmTerminal.AddToList("Read by type", (Command & "<CR>"))
+        frmTerminal.AddToList("Read by type", Command & "<CR>")
         frmTerminal.SendCommand(Command)
         Me.Close()
     End Sub
